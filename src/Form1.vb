@@ -23,6 +23,32 @@ Partial Public Class Form1
     Friend WithEvents NotifyIcon1 As System.Windows.Forms.NotifyIcon
     Private WithEvents tahsilattutartex As System.Windows.Forms.TextBox
 
+    Private Supersc As WebSocketServer
+
+    Private Sub Form1_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        ecrpassword = My.Settings.ecrpassword
+        rstclass = New RstPairingClass
+        Supersc = New WebSocketServer
+        Supersc.Setup(My.Settings.websocketport)
+        AddHandler Supersc.NewSessionConnected, Sub(session) Superscsession = session
+        AddHandler Supersc.NewMessageReceived, AddressOf Supersc_NewMessageReceived
+        Supersc.Start()
+    End Sub
+
+    Private Sub Eslemesocket(ByVal port As String)
+        If rstclass.Esleme(port) Then
+            NotifyIcon1.Icon = My.Resources.yk_on
+            Superscsession.Send("Message" & "|" & "ÖKC eşlendi: " & rstclass.Ping() & "|")
+        Else
+            NotifyIcon1.Icon = My.Resources.yk_off
+            Superscsession.Send("Message" & "|" & "ÖKC bulunamadı." & "|")
+        End If
+    End Sub
+
+    Public Sub ErrorLog(ByVal text As String)
+        IO.File.AppendAllText(IO.Path.Combine(Application.StartupPath, "ErrorLog.txt"), Now & " " & text & vbCrLf)
+    End Sub
+
     '----------------------------------------------------------------------------------------
     'Socket Settings
 
@@ -273,6 +299,11 @@ Partial Public Class Form1
         If rstclass.CariHesapTahsilat("Test Musteri", "12345678901", "12345678901", "Belge NO 1", "29.01.2024", tahsilattutartex.Text) = False Then
 
         End If
+    End Sub
+
+    Private Sub Button20_Click(sender As Object, e As EventArgs) Handles Button20.Click
+        faturaform.ShowDialog()
+        If faturatamam = 1 Then listBox1.Items.Add(rstclass.FaturaSatisGonder(faturano, fatturatcno, fatturavrgno, faturaturu, faturatarihi))
     End Sub
 
     Private Sub Button19_Click(sender As Object, e As EventArgs) Handles Button19.Click
