@@ -20,10 +20,6 @@ Public Class Okc
         Return tutar.Value.ToString("0.00", Globalization.CultureInfo.InvariantCulture)
     End Function
 
-    Private Shared Function Var(ByVal liste As List(Of Decimal?), ByVal no As Integer) As Boolean
-        Return no >= 1 AndAlso no <= liste.Count AndAlso liste(no - 1).HasValue
-    End Function
-
     Public Sub Yaz(ByVal ParamArray text() As String)
         IO.File.AppendAllLines(Ayar("OKC_JOURNAL", "okc-journal.txt"), text)
     End Sub
@@ -74,12 +70,17 @@ Public Class Okc
         Return ""
     End Function
 
-    Public Function SatirIptal(ByVal no As Integer) As String
-        Dim ret = Durum(True, If(Var(satirlar, no), "", no & " nolu satır yok"))
+    ' Voids line or payment no of the open document, printed after its number as numara prints it.
+    Private Function Iptal(ByVal liste As List(Of Decimal?), ByVal no As Integer, ByVal numara As String, ByVal ad As String) As String
+        Dim ret = Durum(True, If(no >= 1 AndAlso no <= liste.Count AndAlso liste(no - 1).HasValue, "", no & " nolu " & ad & " yok"))
         If ret <> "" Then Return ret
-        Yaz(no & ") İPTAL -" & F(satirlar(no - 1)))
-        satirlar(no - 1) = Nothing
+        Yaz(no & numara & " İPTAL -" & F(liste(no - 1)))
+        liste(no - 1) = Nothing
         Return ""
+    End Function
+
+    Public Function SatirIptal(ByVal no As Integer) As String
+        Return Iptal(satirlar, no, ")", "satır")
     End Function
 
     ' A payment; the document closes, with change and footer, once the payments reach its total.
@@ -102,11 +103,7 @@ Public Class Okc
     End Function
 
     Public Function OdemeIptal(ByVal no As Integer) As String
-        Dim ret = Durum(True, If(Var(odemeler, no), "", no & " nolu ödeme yok"))
-        If ret <> "" Then Return ret
-        Yaz(no & ". ödeme İPTAL -" & F(odemeler(no - 1)))
-        odemeler(no - 1) = Nothing
-        Return ""
+        Return Iptal(odemeler, no, ". ödeme", "ödeme")
     End Function
 
     Public Function BelgeIptal() As String
