@@ -77,6 +77,10 @@ Public Class Form1Tests
         Tell("Start")
         Journal()
         Assert.AreEqual("ÖKC COM1: açık belge yok", Click(form.Button19))
+        Dim port = IO.Ports.SerialPort.GetPortNames().LastOrDefault()
+        Environment.SetEnvironmentVariable("OKC_PORT", port)
+        If port IsNot Nothing Then StringAssert.StartsWith("Message|ÖKC eşlendi: ÖKC " & port, Ask("esleme|"))
+        Environment.SetEnvironmentVariable("OKC_PORT", Nothing)
     End Sub
 
     <Test>
