@@ -107,7 +107,7 @@ Partial Public Class Form1
                 rstclass.DigerOdeme(Split(value, "|")(2), Split(value, "|")(1), Split(value, "|")(3))
             End If
             If Split(value, "|")(0) = "Satiriptal" Then
-                If Not IsNumeric(satirnotex.Text) Then Exit Sub
+                If Not IsNumeric(Split(value, "|")(1)) Then Exit Sub
                 rstclass.Satiriptal(Split(value, "|")(1))
             End If
             If Split(value, "|")(0) = "Odemeiptal" Then
@@ -118,7 +118,8 @@ Partial Public Class Form1
                         Superscsession.Send("Message" + "|" + Split(value, "|")(1) + "Nolu Ödeme İptal Eilemedi." + "|")
                     End If
                 Catch
-
+                    ErrorLog("Odemeiptal:" + Err.Description)
+                    Superscsession.Send("Message" + "|" + Split(value, "|")(1) + "Nolu Ödeme İptal Eilemedi." + "|")
                 End Try
             End If
         Catch

@@ -127,20 +127,22 @@ Public Class Form1Tests
     End Sub
 
     <Test>
-    Public Sub LineVoid_OnlyWithALineNumberTyped()
+    Public Sub LineVoid_OnlyWithANumericLineNumber()
         Sell("satis|SatisGonder")
-        form.Controls("satirnotex").Text = ""
-        Tell("Satiriptal|1")
+        Tell("Satiriptal|x")
         StringAssert.DoesNotContain("İPTAL", Journal())
-        form.Controls("satirnotex").Text = "1"
         Tell("Satiriptal|1")
         Printed("1) İPTAL -6.50")
     End Sub
 
     <Test>
-    Public Sub PaymentVoid_VoidsAnExistingPaymentAndTellsOfAMissingOne()
+    Public Sub PaymentVoid_VoidsAnExistingPaymentAndTellsOfAMissingOneOrARegisterError()
         Sell("satis|SatisGonder")
         Tell("Nakit|2")
+        Environment.SetEnvironmentVariable("OKC_JOURNAL", IO.Path.GetTempPath())
+        Assert.AreEqual("Message|1-Nolu Ödeme İptal Ediliyor.|", Ask("Odemeiptal|1"))
+        Assert.AreEqual("Message|1Nolu Ödeme İptal Eilemedi.|", Reply())
+        Environment.SetEnvironmentVariable("OKC_JOURNAL", journalfile)
         Assert.AreEqual("Message|1-Nolu Ödeme İptal Ediliyor.|", Ask("Odemeiptal|1"))
         Printed("1. ödeme İPTAL -2.00")
         Ask("Odemeiptal|5")
