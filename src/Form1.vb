@@ -304,7 +304,7 @@ Partial Public Class Form1
 
     Private Sub Button20_Click(sender As Object, e As EventArgs) Handles Button20.Click
         faturaform.ShowDialog()
-        If faturatamam = 1 Then listBox1.Items.Add(rstclass.FaturaSatisGonder(faturano, fatturatcno, fatturavrgno, faturaturu, faturatarihi))
+        If faturatamam = 1 Then listBox1.Items.Add(rstclass.FaturaSatisGonder(faturano, faturatcno, faturavrgno, faturaturu, faturatarihi))
     End Sub
 
     Private Sub Button19_Click(sender As Object, e As EventArgs) Handles Button19.Click

@@ -6,8 +6,8 @@ Public Class faturaform
     Private Sub button1_Click(sender As System.Object, e As System.EventArgs) Handles button1.Click
 
         faturano = TextBox11.Text
-        fatturatcno = TextBox1.Text
-        fatturavrgno = TextBox2.Text
+        faturatcno = TextBox1.Text
+        faturavrgno = TextBox2.Text
         ' Index follows the designer item order: 0 paper, 1 e-invoice, 2 e-archive.
         faturaturu = m_cmbInvoiceType.SelectedIndex
         faturatarihi = m_dateInvoiceDate.Value
